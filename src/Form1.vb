@@ -236,9 +236,11 @@ Public Class Form1
                     System.Diagnostics.Process.Start(Main.Svf)
                 End If
             End If
-            ' The row is reset on every exit, failures included.
-            Main.Sfm.ListView1.Items(StIndex).SubItems(2).Text = "展開可能"
-            Main.Sfm.ListView1.Items(StIndex).ForeColor = Color.Green
+            ' The row is reset on every exit, failures included, when there is a list.
+            If Main.Sfm IsNot Nothing Then
+                Main.Sfm.ListView1.Items(StIndex).SubItems(2).Text = "展開可能"
+                Main.Sfm.ListView1.Items(StIndex).ForeColor = Color.Green
+            End If
             Stf = ""
 
             TimerEnd("終了します")
