@@ -8,13 +8,13 @@ Public Class Ang
     ''' Same rule for the key file output folder P1B.
     ''' </summary>
     Dim CgFgB As Boolean '出力先フォルダの変更フラグB
+    Dim Clia As New SplitClashA
     ''' <summary>
     ''' Flow: check the inputs, copy them into SplitClashA and run ClsSplit. Then rejoin the result
     ''' with SplitClashB into a temporary file under Main.DmyF, and only then handle the original.
     ''' Any failure shows ErrMsg and returns early.
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim Clia As New SplitClashA
 
         ' The button text doubles as the state: it reads "中止" while ClsSplit is running.
         If Me.Button1.Text = "中止" Then
@@ -25,6 +25,7 @@ Public Class Ang
             End Try
             Exit Sub
         End If
+        Clia = New SplitClashA
 
 
         '入力データのチェック
