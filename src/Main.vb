@@ -169,12 +169,12 @@ Module Main
     ''' separator, the relative part begins with the base folder's own name.
     ''' </summary>
     Public Function ZetPas(ByVal xPass As String, ByVal Mode As Integer) As String
-        Dim xSj() As String = xPass.Split("\")
+        Dim xSj() As String = xPass.Split(Path.DirectorySeparatorChar)
         Dim I As Integer
         Dim xNp As String
         If Mode = 0 Then Return xPass
         If Mode = 1 Then
-            Dim xW() As String = PasA.Split("\")
+            Dim xW() As String = PasA.Split(Path.DirectorySeparatorChar)
             If xW.Length > xSj.Length Then Return "-Err"
             For I = 0 To xW.Length - 1
                 If xW(I) <> xSj(I) Then Return "-Err"
@@ -189,7 +189,7 @@ Module Main
             Return "1" + ControlChars.Lf + xNp
         End If
         If Mode = 2 Then
-            Dim xW() As String = PasB.Split("\")
+            Dim xW() As String = PasB.Split(Path.DirectorySeparatorChar)
             If xW.Length > xSj.Length Then Return "-Err"
             For I = 0 To xW.Length - 1
                 If xW(I) <> xSj(I) Then Return "-Err"
