@@ -19,7 +19,7 @@ Public Class PassInput
             Return
         End If
         PinCd = TextBox1.Text
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub Button1_PreviewKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles TextBox1.PreviewKeyDown

@@ -121,6 +121,7 @@ Public Class FmMainTests
         End Using
         Assert.Equal("pass1234", Main.PinCd)
         Assert.True(Fm.xPsB.Checked)
+        Assert.True(Fm.ListView1.Enabled)
         Assert.Equal("展開可能", Row("locked").SubItems(2).Text)
     End Sub
 
