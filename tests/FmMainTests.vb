@@ -62,12 +62,12 @@ Public Class FmMainTests
 
     <Fact>
     Public Sub ColumnClickSortsByThatColumn()
-        For Each xName In {"b.txt", "c.txt", "a.txt"}
+        For Each xName In {"f.txt", "b.txt", "e.txt", "a.txt", "d.txt", "c.txt"}
             Data(Folder, xName, 10)
         Next
         Show()
         Dialogs.Raise(Fm.ListView1, "OnColumnClick", New ColumnClickEventArgs(0))
-        Assert.Equal({"a.txt", "b.txt", "c.txt"}, Fm.ListView1.Items.Cast(Of ListViewItem).Select(Function(x) x.Text))
+        Assert.Equal({"a.txt", "b.txt", "c.txt", "d.txt", "e.txt", "f.txt"}, Fm.ListView1.Items.Cast(Of ListViewItem).Select(Function(x) x.Text))
     End Sub
 
     <Fact>
