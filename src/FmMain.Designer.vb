@@ -134,6 +134,7 @@ Partial Class FmMain
         '
         'ListView1
         '
+        Me.ListView1.AllowDrop = True
         Me.ListView1.ContextMenuStrip = Me.ContextMenuStrip1
         Me.ListView1.Location = New System.Drawing.Point(12, 56)
         Me.ListView1.Name = "ListView1"
