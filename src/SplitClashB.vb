@@ -141,6 +141,8 @@ Public Class SplitClashB
             End Try
             Hedder = "ファイルＡエラー"
             Exit Function
+        Finally
+            If Hedder <> "" Then Try : xFs1.Close() : Catch : End Try
         End Try
 
         '照合
@@ -312,7 +314,9 @@ LOBC:
 
         Catch xf As Exception
             Hedder = "例外エラー"
-
+        Finally
+            Try : xFs1.Close() : Catch : End Try
+            Try : xFs2.Close() : Catch : End Try
         End Try
 
     End Function

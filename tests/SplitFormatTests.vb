@@ -90,4 +90,16 @@ Public Class SplitFormatTests
         Assert.False(File.Exists(xFile))
         Assert.True(Main.xKill(xFile))
     End Sub
+
+    <Fact>
+    Public Sub FilesHedderReadCanBeShreddedAtOnce()
+        Dim xPlain As String = Data(NewDir(), "plain.txt", 11)
+        Dim xSp As SplitClashA = Split(Data(NewDir(), "doc", 2000), NewDir(), NewDir())
+        Directory.Delete(Path.GetDirectoryName(xSp.xFileB), True)
+        For Each xFile In {xPlain, xSp.xFileA}
+            Call New SplitClashB With {.xFileA = xFile, .Ang = ""}.Hedder()
+            Assert.Equal("+OK", Main.SyuD(xFile))
+            Assert.False(File.Exists(xFile))
+        Next
+    End Sub
 End Class
