@@ -71,17 +71,16 @@ Public Class FmMainTests
     End Sub
 
     <Fact>
-    Public Sub QuickViewerDecryptsAndShredsItsCopy()
-        Split(Data(NewDir(), "memo.txt", 2000), Folder, Keys)
+    Public Sub QuickViewerReEncryptsTheEditedFile()
+        Dim xSp As SplitClashA = SplitEditor(Folder, Keys)
         Show()
-        Row("memo").Selected = True
+        Row("edit").Selected = True
         Fm.ファイルを開くToolStripMenuItem.PerformClick()
-        ' Under Mono the open of the document itself throws; the viewer then cleans up.
-        Assert.Equal("展開可能", Row("memo").SubItems(2).Text)
-        Assert.Empty(Directory.GetFiles(Main.Svf))
+        Assert.Equal("展開可能", Row("edit").SubItems(2).Text)
         Dim xLog As String = String.Join("|", Main.VwFm.Single(Function(x) x IsNot Nothing).ListBox1.Items.Cast(Of String))
-        Assert.Contains("復号完了・アプリケーション終了待ち|", xLog)
-        Assert.Contains("memo.txt破壊成功|終了します", xLog)
+        Assert.Contains("|ハッシュ一致|", xLog)
+        Assert.EndsWith("破壊成功|終了します", xLog)
+        AssertEdited(xSp)
     End Sub
 
     <Fact>

@@ -108,11 +108,10 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub StartWithALauncherFileDecryptsAndLeavesNoTempFile()
-        Dim xSp As SplitClashA = Split(Data(NewDir(), "note.txt", 3000), NewDir(), NewDir())
+    Public Sub StartWithALauncherFileReEncryptsTheEditedFile()
+        Dim xSp As SplitClashA = SplitEditor(NewDir(), NewDir())
         Main.Sfm = Nothing
         Main.main({xSp.xFileA})
-        Assert.Empty(Directory.GetFiles(Main.Svf))
-        Assert.True(File.Exists(xSp.xFileA))
+        AssertEdited(xSp)
     End Sub
 End Class

@@ -19,10 +19,26 @@ Friend Module Make
 
     ''' <summary>Splits src into a launcher in outDir and a key in keyDir, kept at key place 4.</summary>
     Function Split(src As String, outDir As String, keyDir As String, Optional pass As String = "",
-                   Optional secret As Boolean = False) As SplitClashA
+                   Optional secret As Boolean = False, Optional huk As Integer = 0) As SplitClashA
         Dim xSp As New SplitClashA With {.xMoto = src, .SaveDirA = outDir, .SaveDirB = keyDir,
-            .xSave1 = keyDir, .xModeA = 4, .Ang = pass, .Seacret = secret}
+            .xSave1 = keyDir, .xModeA = 4, .Ang = pass, .Seacret = secret, .Huk = huk}
         Assert.Equal("+OK", xSp.ClsSplit())
         Return xSp
     End Function
+
+    ''' <summary>A copy of Editor.exe, which appends "edited" to itself, split to wait for its end (Huk 1).</summary>
+    Function SplitEditor(outDir As String, keyDir As String) As SplitClashA
+        Dim xExe As String = Path.Combine(NewDir(), "edit.exe")
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Editor.exe"), xExe)
+        Return Split(xExe, outDir, keyDir, huk:=1)
+    End Function
+
+    ''' <summary>The launcher now gives back the editor with its edit, and Svf is left empty.</summary>
+    Sub AssertEdited(xSp As SplitClashA)
+        Dim xJn As New SplitClashB With {.xFileA = xSp.xFileA, .Ang = "", .xSave3 = Path.Combine(NewDir(), "out.exe")}
+        Assert.Equal("+ALLOK", xJn.Hedder())
+        Assert.Equal("+OK", xJn.ClsJoin())
+        Assert.Equal(File.ReadAllBytes(xSp.xMoto).Concat(Text.Encoding.ASCII.GetBytes("edited")), File.ReadAllBytes(xJn.xSave3))
+        Assert.Empty(Directory.GetFiles(Main.Svf))
+    End Sub
 End Module
