@@ -184,7 +184,7 @@ Module Main
             xNp = xUA.MakeRelativeUri(xUB).ToString
             ' MakeRelativeUri escapes characters such as spaces as %20, so the path is decoded
             ' back.
-            xNp = HttpUtility.UrlDecode(xNp)
+            xNp = Uri.UnescapeDataString(xNp)
             xNp = xNp.Replace("/", "\")
             Return "1" + ControlChars.Lf + xNp
         End If
@@ -197,7 +197,7 @@ Module Main
             Dim xUA As New Uri(PasB)
             Dim xUB As New Uri(xUA, xPass)
             xNp = xUA.MakeRelativeUri(xUB).ToString
-            xNp = HttpUtility.UrlDecode(xNp)
+            xNp = Uri.UnescapeDataString(xNp)
             xNp = xNp.Replace("/", "\")
             Return "2" + ControlChars.Lf + xNp
         End If

@@ -59,11 +59,11 @@ Public Class SplitFormatTests
         Dim xOld As String = Main.PasA
         Try
             Main.PasA = NewDir()
-            Dim xKeys As String = Path.Combine(Main.PasA, "my keys")
+            Dim xKeys As String = Path.Combine(Main.PasA, "C++ keys")
             Directory.CreateDirectory(xKeys)
             Assert.Equal("-Err", Main.ZetPas(NewDir(), 1))
             Dim xRel As String = Main.ZetPas(xKeys, 1)
-            Assert.Equal("1" & vbLf & Path.GetFileName(Main.PasA) & "\my keys", xRel)
+            Assert.Equal("1" & vbLf & Path.GetFileName(Main.PasA) & "\C++ keys", xRel)
             Assert.Equal(xKeys, Main.SotPas(xRel))
 
             Dim xSp As New SplitClashA With {.xMoto = Data(NewDir(), "d.bin", 2000), .SaveDirA = NewDir(),
