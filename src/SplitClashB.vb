@@ -397,7 +397,7 @@ LOBC:
                 Next
                 xFs3.Write(xK1, 0, xK1.Length)
                 xEr += xK1.Length
-                If xEr >= xFiSize Then Exit Do
+                If xEr >= xFiSize OrElse xK1.Length = 0 Then Exit Do
             Loop
             Try : xFs1.Close() : Catch : End Try
             Try : xFs2.Close() : Catch : End Try

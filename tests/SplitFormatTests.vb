@@ -18,7 +18,7 @@ Public Class SplitFormatTests
     End Sub
 
     <Fact>
-    Public Sub WrongPasswordAndDamagedHeaderAreRefused()
+    Public Sub WrongPasswordAndDamagedPartsAreRefused()
         Dim xDir As String = NewDir()
         Dim xSp As SplitClashA = Split(Data(NewDir(), "doc.bin", 5000), xDir, xDir, "pass1234")
 
@@ -34,6 +34,21 @@ Public Class SplitFormatTests
         File.WriteAllBytes(xJn.xFileA, xBytes)
         xJn.Ang = "pass1234"
         Assert.Equal("このファイルは処理できません。", xJn.Hedder())
+
+        ' Parts cut short end the join with a hash error; the timer's cancel only ends a join that runs on.
+        Dim xCut As SplitClashA = Split(Data(NewDir(), "cut.bin", 5000), NewDir(), NewDir())
+        For Each xFile In {xCut.xFileA, xCut.xFileB}
+            Using xFs As New FileStream(xFile, FileMode.Open)
+                xFs.SetLength(xFs.Length - 1)
+            End Using
+        Next
+        xJn = New SplitClashB With {.xFileA = xCut.xFileA, .SgFile = xCut.xFileB, .Ang = "", .xSave3 = Path.Combine(xDir, "cut.bin")}
+        Assert.Equal("+ALLOK", xJn.Hedder())
+        Using xStop As New Timer With {.Interval = 3000}
+            AddHandler xStop.Tick, Sub() xJn.Cfg = True
+            xStop.Start()
+            Assert.Equal("ハッシュエラー", xJn.ClsJoin())
+        End Using
     End Sub
 
     <Fact>
