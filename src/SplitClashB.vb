@@ -332,6 +332,7 @@ LOBC:
             xFs1 = New FileStream(xFileA, FileMode.Open, FileAccess.Read)
             xFs2 = New FileStream(xFileB, FileMode.Open, FileAccess.Read)
         Catch
+            Try : xFs1.Close() : Catch : End Try
             xE1 = "ファイルを開けません。"
             GoTo LOZA
         End Try
@@ -347,6 +348,7 @@ LOBC:
         Try
             xFs3 = New FileStream(xSave3, FileMode.CreateNew, FileAccess.Write)
         Catch
+            xFs1.Close() : xFs2.Close()
             xE1 = "ファイルを開けません。"
             GoTo LOZA
         End Try
