@@ -462,7 +462,7 @@ LOZA:
             Dim sDs As DriveInfo
             For Each sDs In xDs
                 If sDs.DriveType = xTpe Then
-                    If xFlag Then
+                    If xFlag AndAlso sDs.IsReady Then
                         xGg = GetFiles(sDs.Name, "*" & xExt)
                         If xGg.Length Then
                             For xLV = 0 To xGg.Length - 1
