@@ -65,13 +65,14 @@ Public Class SplitClashA
         Me.xModeB = w_Fnf.CreationTime.ToString
         Me.xModeC = w_Fnf.LastWriteTime.ToString
         Me.xFiSize = w_Fnf.Length.ToString
-        '元ファイル
-        Dim w_Fr As New System.IO.FileStream(Me.xMoto, System.IO.FileMode.Open, IO.FileAccess.Read)
-        '保存ファイルA
-        Dim w_Fs As New System.IO.FileStream(Me.xFileA, System.IO.FileMode.CreateNew, IO.FileAccess.Write)
-        '保存ファイルB
-        Dim w_Fb As New System.IO.FileStream(Me.xFileB, System.IO.FileMode.CreateNew, IO.FileAccess.Write)
+        Dim w_Fr, w_Fs, w_Fb As System.IO.FileStream
         Try
+            '元ファイル
+            w_Fr = New System.IO.FileStream(Me.xMoto, System.IO.FileMode.Open, IO.FileAccess.Read)
+            '保存ファイルA
+            w_Fs = New System.IO.FileStream(Me.xFileA, System.IO.FileMode.CreateNew, IO.FileAccess.Write)
+            '保存ファイルB
+            w_Fb = New System.IO.FileStream(Me.xFileB, System.IO.FileMode.CreateNew, IO.FileAccess.Write)
             MakeRnd()
             Dim w_Btm(1) As Byte
             Dim w_sByte(-1) As Byte
@@ -294,6 +295,11 @@ Public Class SplitClashA
             Try : w_Fr.Close() : Catch ex As Exception : End Try
             Try : w_Fs.Close() : Catch ex As Exception : End Try
             Try : w_Fb.Close() : Catch ex As Exception : End Try
+            'キャンセル・エラー時は作成した分割ファイルを消去
+            If ClsSplit <> "+OK" Then
+                If w_Fs IsNot Nothing Then Main.xKill(Me.xFileA)
+                If w_Fb IsNot Nothing Then Main.xKill(Me.xFileB)
+            End If
         End Try
     End Function
     Private Sub MakeRnd()

@@ -98,13 +98,14 @@ Public Class FormTests
         Using xAng As Ang = NewAng(Data(NewDir(), "big.bin", 30000000), xOut), xDlg As New Dialogs,
               xClick As New Timer With {.Interval = 50}
             AddHandler xClick.Tick, Sub()
-                                        If xAng.Button1.Text = "中止" Then xClick.Stop() : xAng.Button1.PerformClick()
+                                        If Directory.GetFiles(xOut).Length = 2 Then xClick.Stop() : xAng.Button1.PerformClick()
                                     End Sub
             xClick.Start()
             xAng.Button1.PerformClick()
             Assert.Equal({"エラー:キャンセルされました"}, xDlg.Seen)
             Assert.Equal("暗号化開始", xAng.Button1.Text)
         End Using
+        Assert.Empty(Directory.GetFiles(xOut))
     End Sub
 
     <Fact>
