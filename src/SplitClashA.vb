@@ -309,23 +309,20 @@ Public Class SplitClashA
         Next
         Dim kn As Long = CType(Val(s), Long)
         s = ""
-        For wa As Integer = 1 To 5
+        'キーA1+B1がInt32に収まる上限
+        For wa As Integer = 1 To 9
             s = s & "9"
         Next
         Dim km As Long = CType(Val(s), Long)
         Dim wr As Random
+        Dim wb(31) As Byte
         Try
-            wr = New System.Random(CInt(Int(System.Environment.TickCount / 2) + Now.Second))
-            Me.KeyA1 = CType(wr.Next(CType(kn, Integer), CType(km, Integer)).ToString, Long)
-
-            wr = New System.Random(CInt(Int(System.Environment.TickCount / 2) + Now.Hour))
-            Me.KeyA2 = CType(wr.Next(CType(kn, Integer), CType(km, Integer)).ToString, Long)
-
-            wr = New System.Random(CInt(Int(System.Environment.TickCount / 2) + Int(Now.Millisecond / 2)))
-            Me.KeyB1 = CType(wr.Next(CType(kn, Integer), CType(km, Integer)).ToString, Long)
-
-            wr = New System.Random(CInt(Int(System.Environment.TickCount / 2) + Now.Day))
-            Me.KeyB2 = CType(wr.Next(CType(kn, Integer), CType(km, Integer)).ToString, Long)
+            '暗号論的乱数で4つのキーを生成
+            Call New RNGCryptoServiceProvider().GetBytes(wb)
+            Me.KeyA1 = kn + CLng(BitConverter.ToUInt64(wb, 0) Mod CULng(km - kn))
+            Me.KeyA2 = kn + CLng(BitConverter.ToUInt64(wb, 8) Mod CULng(km - kn))
+            Me.KeyB1 = kn + CLng(BitConverter.ToUInt64(wb, 16) Mod CULng(km - kn))
+            Me.KeyB2 = kn + CLng(BitConverter.ToUInt64(wb, 24) Mod CULng(km - kn))
 
         Catch ex As Exception
             wr = New System.Random(CInt(Int(System.Environment.TickCount / 2) + Now.Second))
