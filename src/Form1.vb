@@ -194,8 +194,8 @@ Public Class Form1
                 xAdd("ハッシュ一致")
             End If
             ' The originals are renamed aside in their own folder before the new parts move in,
-            ' because File.Move fails when the target exists. The old parts are then shredded in
-            ' Finally.
+            ' because File.Move fails when the target exists. The old parts join the shred list
+            ' only once the new parts are in place, so a failed swap keeps them.
             Do
                 xRn = Path.Combine(Path.GetDirectoryName(xSize), Path.GetRandomFileName)
                 If File.Exists(xRn) = False Then
@@ -203,15 +203,15 @@ Public Class Form1
                 End If
             Loop
             File.Move(xSize, xRn)
-            xAr.Add(xRn)
             Do
                 xRt = Path.Combine(Path.GetDirectoryName(xHedder), Path.GetRandomFileName)
                 If File.Exists(xRt) = False Then Exit Do
             Loop
             File.Move(xHedder, xRt)
-            xAr.Add(xRt)
             File.Move(xSp.xFileA, xSize)
             File.Move(xSp.xFileB, xHedder)
+            xAr.Add(xRn)
+            xAr.Add(xRt)
 
 
         Catch ex As Exception

@@ -114,5 +114,25 @@ Public Class FormTests
         Main.Sfm = Nothing
         Main.main({xSp.xFileA})
         AssertEdited(xSp)
+
+        ' The key can't be set aside (a folder took its name while the editor ran): the launcher,
+        ' set aside first, is kept and still opens with the key.
+        xSp = SplitEditor(NewDir(), NewDir())
+        Dim xKey As String = Path.Combine(NewDir(), "key")
+        Using xSwap As New Timer With {.Interval = 10}
+            AddHandler xSwap.Tick, Sub()
+                                       If Not File.Exists(Path.Combine(Main.Svf, "edit.exe")) Then Return
+                                       xSwap.Stop()
+                                       File.Move(xSp.xFileB, xKey)
+                                       Directory.CreateDirectory(xSp.xFileB)
+                                   End Sub
+            xSwap.Start()
+            Main.main({xSp.xFileA})
+        End Using
+        Dim xJn As New SplitClashB With {.xFileA = Directory.GetFiles(Path.GetDirectoryName(xSp.xFileA)).Single(),
+            .SgFile = xKey, .Ang = "", .xSave3 = Path.Combine(NewDir(), "out.exe")}
+        Assert.Equal("+ALLOK", xJn.Hedder())
+        Assert.Equal("+OK", xJn.ClsJoin())
+        Assert.Equal(File.ReadAllBytes(xSp.xMoto), File.ReadAllBytes(xJn.xSave3))
     End Sub
 End Class
