@@ -63,7 +63,7 @@ Public Class Ang
 
 
         ' ZetPas returns "-Err" when the folder does not lie under its base. Here T12 passes 1 and
-        ' T13 passes 0.
+        ' T13 passes 2.
         If Me.T4.Checked Then
             If Me.T12.Checked Then
                 If Main.ZetPas(Me.Lb.Text, 1) = "-Err" Then
@@ -71,8 +71,8 @@ Public Class Ang
                     Exit Sub
                 End If
             ElseIf Me.T13.Checked Then
-                If Main.ZetPas(Me.Lb.Text, 0) = "-Err" Then
-                    Main.ErrMsg("指定フォルダがディスクトップにありません")
+                If Main.ZetPas(Me.Lb.Text, 2) = "-Err" Then
+                    Main.ErrMsg("指定フォルダがマイドキュメントにありません")
                     Exit Sub
                 End If
             End If
