@@ -491,7 +491,7 @@ Public Class Ang
     End Sub
 
     Private Sub Ang_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Text = "SplitClash 0.1.1(Beta-2)"
+        Me.Text = Main.xVersion
         Call CmtDrow()
     End Sub
 

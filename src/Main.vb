@@ -83,7 +83,7 @@ Module Main
             'ランダムバイトを書込み
             Dim r As New Random(Environment.TickCount)
             ' The array holds 60001 bytes, because VB bounds are inclusive.
-            Dim data(60000) As Byte
+            Dim data(BufferSize) As Byte
             Dim filesize As Long = fs.Length
             Dim writepos As Long = 0
             '8Pass
@@ -99,7 +99,7 @@ Module Main
                 Loop While writepos <= filesize
             Next
             '1Pass
-            ReDim data(0 To 60000)
+            ReDim data(0 To BufferSize)
             For xh As Long = 0 To data.Length - 1
                 data(xh) = 255
             Next

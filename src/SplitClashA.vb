@@ -112,7 +112,7 @@ Public Class SplitClashA
             IIf(Me.Seacret, "1", "0") & Chr(13)
             w_Btm = Enc.GetBytes(w_xPara)
             'ランダムデータバッファ1
-            w_B = 1000
+            w_B = ClashComm.H_SizeA
             Dim w_Sb(w_B - 1) As Byte
             w_Rnd.NextBytes(w_Sb)
             'キー1
@@ -159,7 +159,7 @@ Public Class SplitClashA
                 Me.KeyB2.ToString & Chr(13)
             w_Btm = Enc.GetBytes(w_xPara)
             'ランダムデータバッファ1
-            w_B = 1000
+            w_B = ClashComm.H_SizeB
             ReDim w_Sb(w_B - 1)
             w_Rnd.NextBytes(w_Sb)
             'キー1
@@ -248,7 +248,7 @@ Public Class SplitClashA
                 Application.DoEvents()
                 If Me.Cfg = True Then Return "キャンセルされました"
                 w_A = w_Fr.Length - w_Fr.Position
-                w_A = IIf(w_A > 60000, 60000, w_A)
+                w_A = IIf(w_A > BufferSize, BufferSize, w_A)
                 ReDim w_Sc(w_A - 1)
                 w_A = w_Fr.Read(w_Sc, 0, w_Sc.Length)
                 w_B = CType(Int(w_A / 2), Integer)

@@ -372,14 +372,14 @@ LOBC:
                 Application.DoEvents()
                 If Cfg Then xE1 = "キャンセルされました" : GoTo LOZA
                 xC1 = xFs1.Length - xFs1.Position
-                xC1 = IIf(xC1 > 60000, 60000, xC1)
+                xC1 = IIf(xC1 > BufferSize, BufferSize, xC1)
                 Dim xM1(xC1 - 1) As Byte
                 Dim xR1(xC1 - 1) As Byte
                 xFs1.Read(xM1, 0, xM1.Length)
                 zRan.NextBytes(xR1)
 
                 xCa = xFs2.Length - xFs2.Position
-                xCa = IIf(xCa > 60000, 60000, xCa)
+                xCa = IIf(xCa > BufferSize, BufferSize, xCa)
                 Dim xM2(xCa - 1) As Byte
                 Dim xR2(xCa - 1) As Byte
                 xFs2.Read(xM2, 0, xM2.Length)
