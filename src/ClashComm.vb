@@ -23,9 +23,8 @@ Module ClashComm
     ''' </summary>
     Function xBx(ByVal xByte() As Byte) As Byte
         Dim [ByTe] As Byte
-        Dim LenB = xByte.Length
-        For I = 0 To LenB - 1
-            [ByTe] = [ByTe] Xor CType(xByte(I), Byte)
+        For I = 0 To xByte.Length - 1
+            [ByTe] = [ByTe] Xor xByte(I)
         Next
         Return [ByTe]
     End Function

@@ -87,8 +87,8 @@ Public Class SplitClashA
                     w_sByte(0) = 99
                     w_sByte(1) = 99
                 End If
-                w_sRndA = CType(w_sByte(0), Int32)
-                w_sRndB = CType(w_sByte(1), Int32)
+                w_sRndA = w_sByte(0)
+                w_sRndB = w_sByte(1)
                 w_Btm(0) = 0
                 w_Btm(1) = 0
             Else
@@ -96,8 +96,8 @@ Public Class SplitClashA
                 Do
                     w_Rnd.NextBytes(w_Btm)
                 Loop Until w_Btm(0) <> 0 AndAlso w_Btm(1) <> 0
-                w_sRndA = CType(w_Btm(0), Int32)
-                w_sRndB = CType(w_Btm(1), Int32)
+                w_sRndA = w_Btm(0)
+                w_sRndB = w_Btm(1)
             End If
             w_Fs.Write(w_Btm, 0, w_Btm.Length)
             Dim w_xPara As String
@@ -116,7 +116,7 @@ Public Class SplitClashA
             Dim w_Sb(w_B - 1) As Byte
             w_Rnd.NextBytes(w_Sb)
             'キー1
-            w_Rnd = New System.Random(CInt(w_sRndA))
+            w_Rnd = New System.Random(w_sRndA)
             'ランダムデータバッファ2
             Dim w_Sa(w_B - 1) As Byte
             w_Rnd.NextBytes(w_Sa)
@@ -125,13 +125,13 @@ Public Class SplitClashA
             Next
             'データバッファとキー1で暗号化
             For w_A = 0 To w_Sb.Length - 1
-                w_Sb(w_A) = CType(w_Sb(w_A) Xor w_Sa(w_A), Byte)
+                w_Sb(w_A) = w_Sb(w_A) Xor w_Sa(w_A)
             Next
             '拡張名1で暗号化
             If Trim(Me.Ang) <> "" Then
                 w_B = 0
                 For w_A = 0 To w_Sb.Length - 1
-                    w_Sb(w_A) = CType(w_Sb(w_A) Xor w_sByte(CType(w_B, Int32)), Byte)
+                    w_Sb(w_A) = w_Sb(w_A) Xor w_sByte(CType(w_B, Int32))
                     w_B = w_B + 1
                     w_B = w_B Mod Me.Ang.Length
                 Next
@@ -139,7 +139,7 @@ Public Class SplitClashA
 
             ReDim Me.Spb(-1)
             '暗号化
-            xSuffleA(CLng(w_sRndB), w_Sb, w_Btm)
+            xSuffleA(w_sRndB, w_Sb, w_Btm)
             'ファイルサイズ
             Dim bt As Byte = ClashComm.xBx(w_Btm)
             w_Fs.WriteByte(bt)
@@ -173,12 +173,12 @@ Public Class SplitClashA
 
             'データバッファとキー1で暗号化
             For w_A = 0 To w_Sb.Length - 1
-                w_Sb(w_A) = CType(w_Sb(w_A) Xor w_Sa(w_A), Byte)
+                w_Sb(w_A) = w_Sb(w_A) Xor w_Sa(w_A)
             Next
             If Trim(Me.Ang) <> "" Then
                 w_B = 0
                 For w_A = 0 To w_Sb.Length - 1
-                    w_Sb(w_A) = CType(w_Sb(w_A) Xor w_sByte(CType(w_B, Int32)), Byte)
+                    w_Sb(w_A) = w_Sb(w_A) Xor w_sByte(CType(w_B, Int32))
                     w_B = w_B + 1
                     w_B = w_B Mod Me.Ang.Length
                 Next
@@ -186,7 +186,7 @@ Public Class SplitClashA
 
             ReDim Me.Spb(-1)
             '暗号化
-            xSuffleA(CLng(w_bRndB), w_Sb, w_Btm)
+            xSuffleA(w_bRndB, w_Sb, w_Btm)
             'ファイルサイズ
             Dim bt2 As Byte = ClashComm.xBx(w_Btm)
             w_Fb.WriteByte(bt2)
@@ -226,10 +226,10 @@ Public Class SplitClashA
                 w_B = CType(Int(w_A / 2), Integer)
                 If w_A Mod 2 = 0 Then
                     'キー2Bで暗号化
-                    w_Sb(w_B) = CType(w_Btm(w_A) Xor w_Se(w_B), Byte)
+                    w_Sb(w_B) = w_Btm(w_A) Xor w_Se(w_B)
                 Else
                     'キー2Aで暗号化
-                    w_Sa(w_B) = CType(w_Btm(w_A) Xor w_Sd(w_B), Byte)
+                    w_Sa(w_B) = w_Btm(w_A) Xor w_Sd(w_B)
                 End If
             Next
             bt = ClashComm.xBx(w_Sb)
@@ -263,10 +263,10 @@ Public Class SplitClashA
                     w_B = CType(Int(w_A / 2), Integer)
                     If w_A Mod 2 = 0 Then
                         'キー2Bで暗号化
-                        w_Btm(w_B) = CType(w_Sc(w_A) Xor w_Se(w_B), Byte)
+                        w_Btm(w_B) = w_Sc(w_A) Xor w_Se(w_B)
                     Else
                         'キー2Aで暗号化
-                        w_Sb(w_B) = CType(w_Sc(w_A) Xor w_Sd(w_B), Byte)
+                        w_Sb(w_B) = w_Sc(w_A) Xor w_Sd(w_B)
                     End If
                 Next
                 ReDim Me.Spb(-1)
@@ -326,10 +326,10 @@ Public Class SplitClashA
 
         Catch ex As Exception
             wr = New System.Random(CInt(Int(System.Environment.TickCount / 2) + Now.Second))
-            Me.KeyA1 = CType(wr.Next(CType(kn, Integer), CType(km, Integer)).ToString, Long)
-            Me.KeyA2 = CType(wr.Next(CType(kn, Integer), CType(km, Integer)).ToString, Long)
-            Me.KeyB1 = CType(wr.Next(CType(kn, Integer), CType(km, Integer)).ToString, Long)
-            Me.KeyB2 = CType(wr.Next(CType(kn, Integer), CType(km, Integer)).ToString, Long)
+            Me.KeyA1 = wr.Next(CType(kn, Integer), CType(km, Integer))
+            Me.KeyA2 = wr.Next(CType(kn, Integer), CType(km, Integer))
+            Me.KeyB1 = wr.Next(CType(kn, Integer), CType(km, Integer))
+            Me.KeyB2 = wr.Next(CType(kn, Integer), CType(km, Integer))
         End Try
 
     End Sub
@@ -339,7 +339,7 @@ Public Class SplitClashA
         Dim rnd As New System.Random(CInt(xKey))
         ReDim Me.Spb(xBs - 1)
 Ruka:
-        w_B = Int(rnd.Next(0, xBs))
+        w_B = rnd.Next(0, xBs)
         w_B = IIf(w_B < 0, 0, w_B)
         w_B = IIf(w_B > xBs, xBs, w_B)
         If w_Bo(w_B) = False Then

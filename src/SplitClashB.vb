@@ -258,7 +258,7 @@ LOT:
             End If
 LOBC:
             '本処理へ
-            xBH = Int(500)
+            xBH = 500
             xBbH = New Byte(xBH - 1) {}
             xBt = xFs1.ReadByte
             xFs1.Read(xBbH, 0, xBbH.Length)
@@ -484,7 +484,7 @@ LOZA:
         ReDim Spb(xBs - 1), xRg(xBs - 1)
         Dim xRr As Long
         Do
-            xRr = Int(xRan.Next(0, xBs))
+            xRr = xRan.Next(0, xBs)
             xRr = IIf(xRr < 0, 0, xRr) : xRr = IIf(xRr > xBs, xBs, xRr)
             If (xRg(xRr) = False) Then
                 xRg(xRr) = True
