@@ -316,7 +316,7 @@ Public Class Ang
         End With
     End Sub
 
-    Private Sub P1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P1A.Click
+    Private Sub P1A_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P1A.Click
         With Me.FolderBrowserDialog1
             .Description = "暗号化後の出力先"
             If IO.Directory.Exists(Me.P1A.Text) Then .SelectedPath = Me.P1A.Text
@@ -330,7 +330,7 @@ Public Class Ang
         End With
     End Sub
 
-    Private Sub L3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P1B.Click
+    Private Sub P1B_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P1B.Click
         With Me.FolderBrowserDialog1
             .Description = "暗号化後の出力先"
             If IO.Directory.Exists(Me.P1B.Text) Then .SelectedPath = Me.P1B.Text

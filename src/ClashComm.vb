@@ -7,9 +7,9 @@ Module ClashComm
     Public Const PsLength = 5
 
     Function xMd5Hash(ByVal xFile As String) As String
-        Dim [ByTe]() As Byte = File.ReadAllBytes(xFile)
+        Dim xData() As Byte = File.ReadAllBytes(xFile)
         Dim md5 As New MD5CryptoServiceProvider
-        Dim Hash() As Byte = md5.ComputeHash([ByTe])
+        Dim Hash() As Byte = md5.ComputeHash(xData)
         Dim sb As New StringBuilder
         For Each MyByte As Byte In Hash
             ' Two lowercase hex digits per byte, so the result is always 32 characters.
@@ -22,10 +22,10 @@ Module ClashComm
     ''' XOR of all bytes; byte order never matters, and an empty array gives 0.
     ''' </summary>
     Function xBx(ByVal xByte() As Byte) As Byte
-        Dim [ByTe] As Byte
+        Dim xSum As Byte
         For I = 0 To xByte.Length - 1
-            [ByTe] = [ByTe] Xor xByte(I)
+            xSum = xSum Xor xByte(I)
         Next
-        Return [ByTe]
+        Return xSum
     End Function
 End Module

@@ -106,8 +106,8 @@ Public Class Form1
 
             Dim xFl As New FileInfo(ProsFile)
             ' Original paths of the two parts, kept as targets for the final swap.
-            Dim xSize As String = Cls.xFileA
-            Dim xHedder As String = Cls.xFileB
+            Dim xOrgA As String = Cls.xFileA
+            Dim xOrgB As String = Cls.xFileB
 
             Dim xTime As Date
             ' If xModeC does not parse, the file is treated as changed and re-encrypted.
@@ -123,9 +123,9 @@ Public Class Form1
 
             ' Checked before anything is written, so a read-only part leaves the originals
             ' untouched.
-            Dim xFbase As New FileInfo(Cls.xFileA)
-            Dim xFattr As New FileInfo(Cls.xFileB)
-            If xFbase.IsReadOnly = True OrElse xFattr.IsReadOnly = True Then
+            Dim xFiA As New FileInfo(Cls.xFileA)
+            Dim xFiB As New FileInfo(Cls.xFileB)
+            If xFiA.IsReadOnly = True OrElse xFiB.IsReadOnly = True Then
                 TimerEnd("ファイルは更新されていますが、読み取り専用のため上書きはできません。")
                 Exit Sub
             End If
@@ -197,19 +197,19 @@ Public Class Form1
             ' because File.Move fails when the target exists. The old parts join the shred list
             ' only once the new parts are in place, so a failed swap keeps them.
             Do
-                xRn = Path.Combine(Path.GetDirectoryName(xSize), Path.GetRandomFileName)
+                xRn = Path.Combine(Path.GetDirectoryName(xOrgA), Path.GetRandomFileName)
                 If File.Exists(xRn) = False Then
                     Exit Do
                 End If
             Loop
-            File.Move(xSize, xRn)
+            File.Move(xOrgA, xRn)
             Do
-                xRt = Path.Combine(Path.GetDirectoryName(xHedder), Path.GetRandomFileName)
+                xRt = Path.Combine(Path.GetDirectoryName(xOrgB), Path.GetRandomFileName)
                 If File.Exists(xRt) = False Then Exit Do
             Loop
-            File.Move(xHedder, xRt)
-            File.Move(xSp.xFileA, xSize)
-            File.Move(xSp.xFileB, xHedder)
+            File.Move(xOrgB, xRt)
+            File.Move(xSp.xFileA, xOrgA)
+            File.Move(xSp.xFileB, xOrgB)
             xAr.Add(xRn)
             xAr.Add(xRt)
 
@@ -231,8 +231,8 @@ Public Class Form1
                 End If
             Next
             If xErf <> 0 Then
-                Dim zRz As MsgBoxResult = MsgBox(xErf.ToString + "個のファイルを削除できませんでした。" & vbLf & "保存先を表示しますか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.Critical, "削除失敗")
-                If zRz = MsgBoxResult.Yes Then
+                Dim xRst As MsgBoxResult = MsgBox(xErf.ToString + "個のファイルを削除できませんでした。" & vbLf & "保存先を表示しますか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.Critical, "削除失敗")
+                If xRst = MsgBoxResult.Yes Then
                     System.Diagnostics.Process.Start(Main.Svf)
                 End If
             End If
@@ -268,8 +268,8 @@ Public Class Form1
 
         ' ProsFile is "" until a path is set, so closing before then asks nothing.
         If File.Exists(ProsFile) = True Then
-            Dim XZX As MsgBoxResult = MsgBox(Path.GetFileName(Cls.xSave3) & "は開かれています。" & vbLf & "このまま終了すると再暗号化・消去されません" & vbLf & "終了しますが？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.Critical, "確認")
-            If XZX = MsgBoxResult.Yes Then
+            Dim xRst As MsgBoxResult = MsgBox(Path.GetFileName(Cls.xSave3) & "は開かれています。" & vbLf & "このまま終了すると再暗号化・消去されません" & vbLf & "終了しますが？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.Critical, "確認")
+            If xRst = MsgBoxResult.Yes Then
                 Main.Sfm.ListView1.Items(StIndex).SubItems(2).Text = "異常終了"
                 Main.Sfm.ListView1.Items(StIndex).ForeColor = Color.Red
                 Me.Dispose()

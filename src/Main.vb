@@ -30,12 +30,10 @@ Module Main
         PinCd = ""
 
         If File.Exists(xFN) Then
-            ' This local Sfm is a Form1 and hides the module field of the same name inside this
-            ' block.
-            Dim Sfm As New Form1
-            Sfm.Stf = xFN
-            Sfm.Visible = False
-            Sfm.xStart()
+            Dim xVw As New Form1
+            xVw.Stf = xFN
+            xVw.Visible = False
+            xVw.xStart()
             Return
         End If
 

@@ -22,7 +22,7 @@ Public Class PassInput
         Me.Close()
     End Sub
 
-    Private Sub Button1_PreviewKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles TextBox1.PreviewKeyDown
+    Private Sub TextBox1_PreviewKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles TextBox1.PreviewKeyDown
         ' Enter in the text box submits just as the button does.
         If e.KeyCode = Keys.Enter Then GoPass()
     End Sub
