@@ -23,15 +23,15 @@ Partial Class FmMain
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FmMain))
         Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.ファイルを開くToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem
+        Me.復号して保存ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator
-        Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem
+        Me.リストの更新ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator
         Me.一時ファイル保存フォルダを開くToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.一時フォルダのファイルを処理ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator
         Me.暗号化ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripMenuItem
+        Me.パスワードToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.xPsA = New System.Windows.Forms.ToolStripMenuItem
         Me.xPsB = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator
@@ -45,7 +45,7 @@ Partial Class FmMain
         '
         'ContextMenuStrip1
         '
-        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ファイルを開くToolStripMenuItem, Me.ToolStripMenuItem2, Me.ToolStripSeparator1, Me.ToolStripMenuItem1, Me.ToolStripSeparator4, Me.一時ファイル保存フォルダを開くToolStripMenuItem, Me.一時フォルダのファイルを処理ToolStripMenuItem, Me.ToolStripSeparator2, Me.暗号化ToolStripMenuItem, Me.ToolStripMenuItem3, Me.ToolStripSeparator3, Me.シュレッダーウインドウを開くToolStripMenuItem})
+        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ファイルを開くToolStripMenuItem, Me.復号して保存ToolStripMenuItem, Me.ToolStripSeparator1, Me.リストの更新ToolStripMenuItem, Me.ToolStripSeparator4, Me.一時ファイル保存フォルダを開くToolStripMenuItem, Me.一時フォルダのファイルを処理ToolStripMenuItem, Me.ToolStripSeparator2, Me.暗号化ToolStripMenuItem, Me.パスワードToolStripMenuItem, Me.ToolStripSeparator3, Me.シュレッダーウインドウを開くToolStripMenuItem})
         Me.ContextMenuStrip1.Name = "ContextMenuStrip1"
         Me.ContextMenuStrip1.Size = New System.Drawing.Size(221, 204)
         '
@@ -55,22 +55,22 @@ Partial Class FmMain
         Me.ファイルを開くToolStripMenuItem.Size = New System.Drawing.Size(220, 22)
         Me.ファイルを開くToolStripMenuItem.Text = "ファイルを開く（クイックビューワー）"
         '
-        'ToolStripMenuItem2
+        '復号して保存ToolStripMenuItem
         '
-        Me.ToolStripMenuItem2.Name = "ToolStripMenuItem2"
-        Me.ToolStripMenuItem2.Size = New System.Drawing.Size(220, 22)
-        Me.ToolStripMenuItem2.Text = "復号して保存"
+        Me.復号して保存ToolStripMenuItem.Name = "復号して保存ToolStripMenuItem"
+        Me.復号して保存ToolStripMenuItem.Size = New System.Drawing.Size(220, 22)
+        Me.復号して保存ToolStripMenuItem.Text = "復号して保存"
         '
         'ToolStripSeparator1
         '
         Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
         Me.ToolStripSeparator1.Size = New System.Drawing.Size(217, 6)
         '
-        'ToolStripMenuItem1
+        'リストの更新ToolStripMenuItem
         '
-        Me.ToolStripMenuItem1.Name = "ToolStripMenuItem1"
-        Me.ToolStripMenuItem1.Size = New System.Drawing.Size(220, 22)
-        Me.ToolStripMenuItem1.Text = "リストの更新"
+        Me.リストの更新ToolStripMenuItem.Name = "リストの更新ToolStripMenuItem"
+        Me.リストの更新ToolStripMenuItem.Size = New System.Drawing.Size(220, 22)
+        Me.リストの更新ToolStripMenuItem.Text = "リストの更新"
         '
         'ToolStripSeparator4
         '
@@ -100,12 +100,12 @@ Partial Class FmMain
         Me.暗号化ToolStripMenuItem.Size = New System.Drawing.Size(220, 22)
         Me.暗号化ToolStripMenuItem.Text = "暗号化"
         '
-        'ToolStripMenuItem3
+        'パスワードToolStripMenuItem
         '
-        Me.ToolStripMenuItem3.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.xPsA, Me.xPsB})
-        Me.ToolStripMenuItem3.Name = "ToolStripMenuItem3"
-        Me.ToolStripMenuItem3.Size = New System.Drawing.Size(220, 22)
-        Me.ToolStripMenuItem3.Text = "パスワード"
+        Me.パスワードToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.xPsA, Me.xPsB})
+        Me.パスワードToolStripMenuItem.Name = "パスワードToolStripMenuItem"
+        Me.パスワードToolStripMenuItem.Size = New System.Drawing.Size(220, 22)
+        Me.パスワードToolStripMenuItem.Text = "パスワード"
         '
         'xPsA
         '
@@ -172,18 +172,18 @@ Partial Class FmMain
     Friend WithEvents ListView1 As System.Windows.Forms.ListView
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
-    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents リストの更新ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents 一時ファイル保存フォルダを開くToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents 一時フォルダのファイルを処理ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents 暗号化ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 復号して保存ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents シュレッダーウインドウを開くToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
     Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents パスワードToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents xPsA As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents xPsB As System.Windows.Forms.ToolStripMenuItem
 End Class

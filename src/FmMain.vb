@@ -387,7 +387,7 @@ Public Class FmMain
         Me.Label1.Width = Me.ListView1.Width
     End Sub
 
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
+    Private Sub リストの更新ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles リストの更新ToolStripMenuItem.Click
         Me.DrowList(Me.Label1.Text)
     End Sub
 
@@ -425,7 +425,7 @@ Public Class FmMain
         Me.Visible = True
     End Sub
 
-    Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem2.Click
+    Private Sub 復号して保存ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 復号して保存ToolStripMenuItem.Click
         If Me.ListView1.SelectedItems.Count = 0 Then Exit Sub
 
         Dim vxF As String = System.IO.Path.Combine(Me.Label1.Text, Me.ListView1.SelectedItems(0).Text)

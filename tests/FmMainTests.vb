@@ -92,7 +92,7 @@ Public Class FmMainTests
 
         Row("report").Selected = True
         Using xDlg As New Dialogs(AddressOf Dialogs.Accept)
-            Fm.ToolStripMenuItem2.PerformClick()
+            Fm.復号して保存ToolStripMenuItem.PerformClick()
             Assert.Equal("SplitClash:復号完了", xDlg.Seen.Last)
         End Using
         Assert.Equal(File.ReadAllBytes(xSrc), File.ReadAllBytes(Path.Combine(Folder, "report.pdf")))
@@ -100,7 +100,7 @@ Public Class FmMainTests
         Row("report").Selected = False
         Row("lost").Selected = True
         Using xDlg As New Dialogs
-            Fm.ToolStripMenuItem2.PerformClick()
+            Fm.復号して保存ToolStripMenuItem.PerformClick()
             Assert.Equal({"エラー:キーファイルが無いので復号できません。"}, xDlg.Seen)
         End Using
     End Sub
